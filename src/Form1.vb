@@ -90,9 +90,9 @@ Public Class Form1
 
         m_cardId.Clear()
         For u32CardNo = 0 To 15
-            ' Only card numbers 0 to 15 are tried, and only those whose open call returns 1024 are
-            ' listed.
-            If (PCI1230.Pci1230Open(u32CardNo) = 1024) Then
+            ' Only card numbers 0 to 15 are tried, and only those whose open call returns
+            ' PCI1230Success are listed.
+            If (PCI1230.Pci1230Open(u32CardNo) = PCI1230.PCI1230Success) Then
                 m_cardId.Add(u32CardNo)
             End If
         Next
