@@ -13,7 +13,6 @@ Public Class Form1
         m_cardId = New ArrayList()
 
         Dim vGap As Integer = 60
-        Dim vMarginX As Integer = 50
         Dim vSize As System.Drawing.Size = New System.Drawing.Size(50, 25)
         Dim intCount As Integer
         For intCount = 0 To 7
