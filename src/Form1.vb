@@ -85,14 +85,14 @@ Public Class Form1
             m_CheckBoxDI(intCount).Enabled = True
         Next
 
-        Dim u32CardNo As Integer
+        Dim cardNo As Integer
 
         m_cardId.Clear()
-        For u32CardNo = 0 To 15
+        For cardNo = 0 To 15
             ' Only card numbers 0 to 15 are tried, and only those whose open call returns
             ' PCI1230Success are listed.
-            If (PCI1230.Pci1230Open(u32CardNo) = PCI1230.PCI1230Success) Then
-                m_cardId.Add(u32CardNo)
+            If (PCI1230.Pci1230Open(cardNo) = PCI1230.PCI1230Success) Then
+                m_cardId.Add(cardNo)
             End If
         Next
         If (m_cardId.Count > 0) Then
