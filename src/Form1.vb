@@ -115,7 +115,7 @@ Public Class Form1
         Dim cardIndex As Integer
         Dim dibuf As UInteger
 
-        Dim doMaxValue As UInteger = 0
+        Dim dobuf As UInteger = 0
         dibuf = 0
         Dim intCount As Integer
 
@@ -123,7 +123,7 @@ Public Class Form1
             If (m_CheckBoxDO(intCount).Checked = True) Then
                 ' Each checked box adds its bit weight, so DO0 and DO3 checked gives 1 + 8 = 9.
                 ' All 32 checked gives 4294967295, which still fits in a UInteger.
-                doMaxValue = CType((doMaxValue + Math.Pow(2, intCount)), UInteger)
+                dobuf = CType((dobuf + Math.Pow(2, intCount)), UInteger)
             End If
         Next
 
@@ -135,7 +135,7 @@ Public Class Form1
         ' shown cleared.
         If (m_cardId.Count > 0) Then
             'Call PCI-1230 to write Digital output data
-            PCI1230.Pci1230Write(CType(m_cardId.Item(cardIndex), UInteger), doMaxValue)
+            PCI1230.Pci1230Write(CType(m_cardId.Item(cardIndex), UInteger), dobuf)
             'Call PCI-1230 to read Digital input data.
             PCI1230.Pci1230Read(CType(m_cardId.Item(cardIndex), UInteger), dibuf)
         End If
